@@ -103,9 +103,9 @@ Namespace ASP
             ' The div starts hidden, and its inner markup comes from the string resource.
             CType(ctrl, IAttributeAccessor).SetAttribute("style", "display: none")
             Dim parser As IParserAccessor = CType(ctrl, IParserAccessor)
-            ' The two numbers are an offset and a length into the page's string resource. This
-            ' chunk covers characters 0 to 307, so the next chunk starts at 308.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 308, True))
+            ' The two numbers are a byte offset and a length into the page's string resource, which
+            ' holds Dialysis/DialysisRequest.aspx as it is. This chunk covers bytes 4895 to 5536.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4895, 642, True))
             Return ctrl
         End Function
 
@@ -637,9 +637,9 @@ Namespace ASP
 
         ''' <summary>
         ''' AppSearch interleaves static markup chunks from the string resource with the input
-        ''' controls, in page order. Each chunk starts where the previous one ended: 308 + 1213 =
-        ''' 1521, then 1521 + 637 = 2158, and so on. Adding or removing static text therefore shifts
-        ''' every later offset.
+        ''' controls, in page order. Each chunk is the markup between two server controls: 6769 + 215 =
+        ''' 6984 is where txt_StartDate starts, and its tag ends at 7166. Adding or removing text in
+        ''' the .aspx therefore shifts every later offset.
         ''' </summary>
         <DebuggerNonUserCode()>
         Private Function __BuildControlAppSearch() As HtmlGenericControl
@@ -649,79 +649,79 @@ Namespace ASP
             ctrl.ID = "AppSearch"
             CType(ctrl, IAttributeAccessor).SetAttribute("style", "display: block; height: 92%; box-sizing: border-box;" & vbCrLf & "                                    width: 100%")
             Dim parser As IParserAccessor = CType(ctrl, IParserAccessor)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(308, 1213, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6769, 215, True))
             Dim startDate As HtmlInputText = Me.__BuildControltxt_StartDate()
             parser.AddParsedSubObject(startDate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(1521, 637, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7166, 245, True))
             Dim frequency As HtmlInputText = Me.__BuildControltxt_frequency()
             parser.AddParsedSubObject(frequency)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(2158, 638, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7564, 246, True))
             Dim dryWeight As HtmlInputText = Me.__BuildControltxt_dryweight()
             parser.AddParsedSubObject(dryWeight)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(2796, 617, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7988, 253, True))
             Dim dialysisType As HtmlInputText = Me.__BuildControltxt_dialysisType()
             parser.AddParsedSubObject(dialysisType)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3413, 645, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(8397, 250, True))
             Dim dialysateType As HtmlInputText = Me.__BuildControltxt_dialysateType()
             parser.AddParsedSubObject(dialysateType)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4058, 635, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(8804, 305, True))
             Dim duration As HtmlInputText = Me.__BuildControltxt_duration()
             parser.AddParsedSubObject(duration)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4693, 705, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(9336, 256, True))
             Dim heparin As HtmlInputCheckBox = Me.__BuildControlchkHeparinYes()
             parser.AddParsedSubObject(heparin)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5398, 1034, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(9651, 249, True))
             Dim antiCoag As HtmlInputText = Me.__BuildControltxt_AntiCoag()
             parser.AddParsedSubObject(antiCoag)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6432, 651, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(10041, 255, True))
             Dim antiCoagType As HtmlInputText = Me.__BuildControltxt_AntiCoagType()
             parser.AddParsedSubObject(antiCoagType)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7083, 631, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(10450, 242, True))
             Dim dosage As HtmlInputText = Me.__BuildControltxt_Dosage()
             parser.AddParsedSubObject(dosage)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7714, 716, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(10870, 244, True))
             Dim infusion As HtmlInputText = Me.__BuildControltxt_Infusion()
             parser.AddParsedSubObject(infusion)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(8430, 733, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11294, 251, True))
             Dim bloodFlowRate As HtmlInputText = Me.__BuildControltxt_bloodflowrate()
             parser.AddParsedSubObject(bloodFlowRate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(9163, 738, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11730, 255, True))
             Dim dialysateFlowRate As HtmlInputText = Me.__BuildControltxt_dialysateflowrate()
             parser.AddParsedSubObject(dialysateFlowRate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(9901, 764, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12174, 249, True))
             Dim hbv As HtmlInputCheckBox = Me.__BuildControlchkHBV()
             parser.AddParsedSubObject(hbv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(10665, 368, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12492, 151, True))
             Dim hbsAgDate As HtmlInputText = Me.__BuildControltxtHbsAgDate()
             parser.AddParsedSubObject(hbsAgDate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11033, 324, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12815, 71, True))
             Dim hcv As HtmlInputCheckBox = Me.__BuildControlchkHCV()
             parser.AddParsedSubObject(hcv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11357, 366, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12955, 151, True))
             Dim hcvDate As HtmlInputText = Me.__BuildControltxthcvDate()
             parser.AddParsedSubObject(hcvDate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11723, 324, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13276, 71, True))
             Dim hiv As HtmlInputCheckBox = Me.__BuildControlchkHIV()
             parser.AddParsedSubObject(hiv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12047, 366, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13416, 122, True))
             Dim hivDate As HtmlInputText = Me.__BuildControltxtHivDate()
             parser.AddParsedSubObject(hivDate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12413, 324, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13708, 73, True))
             Dim hbsAb As HtmlInputCheckBox = Me.__BuildControlchkHBsAb()
             parser.AddParsedSubObject(hbsAb)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12737, 370, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13852, 126, True))
             Dim hbsAbDate As HtmlInputText = Me.__BuildControltxtHbsAbDate()
             parser.AddParsedSubObject(hbsAbDate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13107, 641, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(14152, 251, True))
             Dim patStatus As DropDownList = Me.__BuildControlddlPatStatus()
             parser.AddParsedSubObject(patStatus)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13748, 632, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(14743, 165, True))
             Dim remarks As HtmlTextArea = Me.__BuildControltxtRemarks()
             parser.AddParsedSubObject(remarks)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(14380, 808, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(15171, 408, True))
             Dim commorbidities As CheckBoxList = Me.__BuildControlchkcommorbidities()
             parser.AddParsedSubObject(commorbidities)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(15188, 852, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(15793, 91, True))
             Dim dialysateTypeHidden As HtmlInputHidden = Me.__BuildControlhidDialysateType()
             parser.AddParsedSubObject(dialysateTypeHidden)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                                    "))
@@ -739,8 +739,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                                    "))
             Dim dpSlnoHidden As HtmlInputHidden = Me.__BuildControlhidDPSlno()
             parser.AddParsedSubObject(dpSlnoHidden)
-            ' 16040 + 280 = 16320, which is the offset where __BuildControl__control4 continues.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16040, 280, True))
+            ' From the end of hidDPSlno to AppSearch's closing tag.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16554, 21, True))
             Return ctrl
         End Function
 
@@ -909,11 +909,11 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                "))
             Dim patientInfoDiv As HtmlGenericControl = Me.__BuildControlPatientInfo()
             parser.AddParsedSubObject(patientInfoDiv)
-            ' 16320 + 302 = 16622, and 16622 + 365 = 16987, which is where form1 continues.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16320, 302, True))
+            ' The markup between PatientInfo and AppSearch, then between AppSearch and btnPrev.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6604, 21, True))
             Dim searchDiv As HtmlGenericControl = Me.__BuildControlAppSearch()
             parser.AddParsedSubObject(searchDiv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16622, 365, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16581, 123, True))
             Dim prevButton As HtmlButton = Me.__BuildControlbtnPrev()
             parser.AddParsedSubObject(prevButton)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                        "))
@@ -996,8 +996,8 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
             Dim firstPanel As UpdatePanel = Me.__BuildControlupdatepanel1()
             parser.AddParsedSubObject(firstPanel)
-            ' 16987 + 557 = 17544, which is where the render method's first chunk starts.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16987, 557, True))
+            ' The markup between the two UpdatePanels.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5621, 133, True))
             Dim secondPanel As UpdatePanel = Me.__BuildControlupdatepanel2()
             parser.AddParsedSubObject(secondPanel)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    </div>" & vbCrLf & "    "))
@@ -1024,12 +1024,13 @@ Namespace ASP
         ''' second top-level control would never be rendered.
         ''' </summary>
         Private Sub __Render__control1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
-            ' 17544 + 10888 = 28432, which is where the second chunk starts.
-            Me.WriteUTF8ResourceString(__w, 17544, 10888, True)
+            ' The head up to Request("Module"): bytes 135 to 266 of the .aspx.
+            Me.WriteUTF8ResourceString(__w, 135, 132, True)
             ' Request("Module") is looked up across the query string, form, cookies and server
             ' variables. It is HTML-encoded before being written into <head>, ahead of <title>.
             __w.Write(HttpUtility.HtmlEncode(Request("Module")))
-            Me.WriteUTF8ResourceString(__w, 28432, 14242, True)
+            ' The rest of the head and the body, up to form1.
+            Me.WriteUTF8ResourceString(__w, 290, 3568, True)
             parameterContainer.Controls(0).RenderControl(__w)
             __w.Write(vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf)
         End Sub

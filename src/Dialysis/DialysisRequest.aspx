@@ -13,9 +13,12 @@
     <link href="../Dialysis/Styles/DialysisRequest.css" rel="stylesheet" type="text/css" />
     <link href="../../Sysatro.CSS/Style.css" rel="stylesheet" type="text/css" />
 
+    <link href="../Scripts/jquery-ui/jquery-ui.min.css" rel="stylesheet" type="text/css" />
+
+    <script src="../Scripts/jquery.min.js" type="text/javascript"></script>
+    <script src="../Scripts/jquery-ui/jquery-ui.min.js" type="text/javascript"></script>
     <script src="../BlockNavigation/jquery.blockUI.js" type="text/javascript"></script>
     <script src="../BlockNavigation/jquery.mousewheel.min.js" type="text/javascript"></script>
-    <script src="../BlockNavigation/jquery.nav.js" type="text/javascript"></script>
     <script src="../Scripts/bsneClinical.js" type="text/javascript"></script>
     <script src="../../Sysatro.Script/jquery.autocomplete.js" type="text/javascript"></script>
     <script src="Scripts/DialysisRequest.js" type="text/javascript"></script>

@@ -407,7 +407,7 @@ Partial Class Dialysis_DialysisRequest
         End If
 
 
-        txt_Dosage.Value = IIf(Not IsDBNull(_drPresc("PRN_DOSAGE")) AndAlso _drPresc("PRN_DIALYSATE") > 0, _drPresc("PRN_DOSAGE"), "")
+        txt_Dosage.Value = IIf(Not IsDBNull(_drPresc("PRN_DOSAGE")) AndAlso _drPresc("PRN_DOSAGE") > 0, _drPresc("PRN_DOSAGE"), "")
         txt_Infusion.Value = IIf(Not IsDBNull(_drPresc("PRN_INFUICION")) AndAlso _drPresc("PRN_INFUICION") > 0, _drPresc("PRN_INFUICION"), "")
         txt_bloodflowrate.Value = IIf(Not IsDBNull(_drPresc("PRN_PUMPSPEED")) AndAlso _drPresc("PRN_PUMPSPEED") > 0, _drPresc("PRN_PUMPSPEED"), "")
         txt_dialysateflowrate.Value = IIf(Not IsDBNull(_drPresc("PRN_DIALYSATE")) AndAlso _drPresc("PRN_DIALYSATE") > 0, _drPresc("PRN_DIALYSATE"), "")

@@ -1,3 +1,4 @@
+Imports System.Text.RegularExpressions
 Imports Xunit
 
 ''' <summary>Opening the request form for a patient's visit.</summary>
@@ -83,6 +84,20 @@ Public Class OpenFormTests
         Assert.DoesNotContain(LockScript, browser.Get(visit.Url()).Html)
         Site.Sql("INSERT INTO DIALYSIS_SCHEDULES (DP_SLNO, DSD_DATE) SELECT DP_SLNO, '2026-12-20' FROM DIALYSIS_REQUESTS WHERE PT_NO = @p0", visit.PtNo)
         Assert.Contains(LockScript & "$('#btnNew').removeAttr('disabled');", browser.Get(visit.Url()).Html)
+    End Sub
+
+    ''' <summary>A partial postback writes back only what stands inside the panel's element.</summary>
+    <Fact>
+    Public Sub KeepsTheButtonsAndVisitFieldsInsideTheirPanel()
+        Dim html As String = Site.SignedIn().Get(New Visit().Url()).Html
+        Dim panel As Integer = html.IndexOf("<div id=""updatepanel2""")
+        For Each id As String In {"btSave", "hdndpSlno", "hdnopnkey", "hidVscslno", "hidDocode", "hidPhysioCode", "hidRequestOPIP"}
+            Dim depth As Integer = 0
+            For Each tag As Match In Regex.Matches(html.Substring(panel, html.IndexOf($"id=""{id}""") - panel), "</?div\b")
+                depth += If(tag.Value = "<div", 1, -1)
+                Assert.True(depth > 0, id & " stands after updatepanel2's element ends")
+            Next
+        Next
     End Sub
 
     <Fact>

@@ -913,7 +913,7 @@ Namespace ASP
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6604, 21, True))
             Dim searchDiv As HtmlGenericControl = Me.__BuildControlAppSearch()
             parser.AddParsedSubObject(searchDiv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16581, 123, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16581, 100, True))
             Dim prevButton As HtmlButton = Me.__BuildControlbtnPrev()
             parser.AddParsedSubObject(prevButton)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                        "))
@@ -1000,7 +1000,7 @@ Namespace ASP
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5621, 133, True))
             Dim secondPanel As UpdatePanel = Me.__BuildControlupdatepanel2()
             parser.AddParsedSubObject(secondPanel)
-            parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    </div>" & vbCrLf & "    "))
+            parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                </div>" & vbCrLf & "    </div>" & vbCrLf & "    "))
             Return ctrl
         End Function
 

@@ -325,7 +325,6 @@
                                                     <input type="hidden" id="hidDialFrequency" runat="server" value="" />
                                                     <input type="hidden" id="hidDPSlno" runat="server" value="" />
                     </div>
-                </div>
                 <div>
                     <div style="text-align: center">
                         <button id="btnPrev" runat="server" class="NewButton" style="font-weight: normal">
@@ -357,6 +356,7 @@
             <asp:AsyncPostBackTrigger ControlID="btnLoad" EventName="ServerClick"/>
         </Triggers>
     </asp:UpdatePanel>
+                </div>
     </div>
     </form>
 </body>

@@ -47,6 +47,7 @@ Public Class OpenFormTests
         Assert.Equal("Twice a week", form.Value("txt_frequency"))
         Assert.Equal("Haemodialysis", form.Value("txt_dialysisType"))
         Assert.Equal("Bicarbonate", form.Value("txt_dialysateType"))
+        Assert.Equal(latest.ToString(), browser.Get(visit.Url() & "&DPSLNO=").Value("hidDPSlno"))
 
         form = browser.Get(visit.Url() & "&DPSLNO=" & first)
         Assert.Equal(first.ToString(), form.Value("hidDPSlno"))

@@ -73,6 +73,7 @@ Public Class RequestTests
         Dim dpSlno As Long = visit.AddRequest()
         Dim browser As Site = Site.SignedIn()
         Dim form As Form = browser.Get(visit.Url())
+        Site.SignedIn().Get(New Visit().Url())
         form.Fields("txt_dryweight") = "58"
         Assert.Contains(Saved, browser.Post(form, "btSave").Html)
         Assert.Equal(1L, RequestCount(visit))

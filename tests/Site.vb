@@ -5,9 +5,6 @@ Imports System.Text.RegularExpressions
 Imports System.Xml.Linq
 Imports Npgsql
 
-' The page keeps its mode in a Shared field, so the tests post one at a time.
-<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>The started site (SITE_URL, else http://127.0.0.1:8080), a browser's session of it, and its
 ''' database (the connection string of src/web.config), where each test arranges its own rows.</summary>
 Public Class Site

@@ -14,7 +14,14 @@ Partial Class Dialysis_DialysisRequest
     Dim objDialysisdto As New Cylaza.Mediware.CAS.Core.Dialysis()
     Dim objDialysisBLL As New Cylaza.Mediware.CAS.Domain.DialysisBLL
     Dim _opConsultBll As New Cylaza.Mediware.CAS.Domain.OpConsultBLL
-    Public Shared Pagemode As String
+    Public Property Pagemode As String
+        Get
+            Return ViewState("Pagemode")
+        End Get
+        Set(ByVal value As String)
+            ViewState("Pagemode") = value
+        End Set
+    End Property
     Private _opConsulDto As New Cylaza.Mediware.CAS.Core.OpConsultDto
     Private _ipConsultDto As New Cylaza.Mediware.CAS.Core.IPConsultDto
     Private _ipConsultBll As New Cylaza.Mediware.CAS.Domain.IPConsultBLL
@@ -52,22 +59,22 @@ Partial Class Dialysis_DialysisRequest
                             lblid.InnerText = dtPatientDetails.Rows(0)("PT_NO").ToString().Trim()
                             lblname.InnerText = dtPatientDetails.Rows(0)("PTC_TITLE").ToString().Trim() & " " & dtPatientDetails.Rows(0)("PTC_PTNAME").ToString().Trim()
                             lblAge.InnerText = GetGender(dtPatientDetails.Rows(0)("PTC_SEX")) + "/" + dtPatientDetails.Rows(0)("PtAge").ToString().Trim()
-                            If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_PRADD1").ToString().Trim()) Then
+                            If dtPatientDetails.Rows(0)("PTC_PRADD1").ToString().Trim() <> "" Then
                                 Add = dtPatientDetails.Rows(0)("PTC_PRADD1").ToString().Trim() + ","
                             Else
                                 Add = ""
                             End If
-                            If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_PRADD2").ToString().Trim()) Then
+                            If dtPatientDetails.Rows(0)("PTC_PRADD2").ToString().Trim() <> "" Then
                                 Add = Add + dtPatientDetails.Rows(0)("PTC_PRADD2").ToString().Trim() + ","
                             Else
                                 Add = Add & ""
                             End If
-                            If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_PRADD3").ToString().Trim()) Then
+                            If dtPatientDetails.Rows(0)("PTC_PRADD3").ToString().Trim() <> "" Then
                                 Add = Add + dtPatientDetails.Rows(0)("PTC_PRADD3").ToString().Trim() + ","
                             Else
                                 Add = Add & ""
                             End If
-                            If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_PRADD4").ToString().Trim()) Then
+                            If dtPatientDetails.Rows(0)("PTC_PRADD4").ToString().Trim() <> "" Then
                                 Add = Add + dtPatientDetails.Rows(0)("PTC_PRADD4").ToString().Trim() + ","
                             Else
                                 Add = Add & ""
@@ -105,22 +112,22 @@ Partial Class Dialysis_DialysisRequest
                         lblid.InnerText = dtPatientDetails.Rows(0)("PT_NO").ToString().Trim()
                         lblname.InnerText = dtPatientDetails.Rows(0)("PTC_TITLE").ToString().Trim() & " " & dtPatientDetails.Rows(0)("PTC_PTNAME").ToString().Trim()
                         lblAge.InnerText = GetGender(dtPatientDetails.Rows(0)("PTC_SEX")) + "/" + dtPatientDetails.Rows(0)("PtAge").ToString().Trim()
-                        If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_PRADD1").ToString().Trim()) Then
+                        If dtPatientDetails.Rows(0)("PTC_PRADD1").ToString().Trim() <> "" Then
                             Add = dtPatientDetails.Rows(0)("PTC_PRADD1").ToString().Trim() + ","
                         Else
                             Add = ""
                         End If
-                        If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_PRADD2").ToString().Trim()) Then
+                        If dtPatientDetails.Rows(0)("PTC_PRADD2").ToString().Trim() <> "" Then
                             Add = Add + dtPatientDetails.Rows(0)("PTC_PRADD2").ToString().Trim() + ","
                         Else
                             Add = Add & ""
                         End If
-                        If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_PRADD3").ToString().Trim()) Then
+                        If dtPatientDetails.Rows(0)("PTC_PRADD3").ToString().Trim() <> "" Then
                             Add = Add + dtPatientDetails.Rows(0)("PTC_PRADD3").ToString().Trim() + ","
                         Else
                             Add = Add & ""
                         End If
-                        If Not IsDBNull(dtPatientDetails.Rows(0)("PTC_PRADD4").ToString().Trim()) Then
+                        If dtPatientDetails.Rows(0)("PTC_PRADD4").ToString().Trim() <> "" Then
                             Add = Add + dtPatientDetails.Rows(0)("PTC_PRADD4").ToString().Trim() + ","
                         Else
                             Add = Add & ""
@@ -268,7 +275,7 @@ Partial Class Dialysis_DialysisRequest
 
         _dtPresc = bll.GetPrescriptions(0, Request("Pt_No"), 0)
 
-        If opnKey > 0 Or DpSlno > 0 Then
+        If opnKey > 0 OrElse Val(DpSlno) > 0 Then
             If DpSlno <> Nothing Then
                 If _dtPresc.Select("DP_SLNO=" & DpSlno & "", "").Length > 0 Then
                     dtFilteredPres = _dtPresc.Select("DP_SLNO=" & DpSlno & "", "DP_SLNO DESC").CopyToDataTable()

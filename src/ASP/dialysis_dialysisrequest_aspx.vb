@@ -104,8 +104,8 @@ Namespace ASP
             CType(ctrl, IAttributeAccessor).SetAttribute("style", "display: none")
             Dim parser As IParserAccessor = CType(ctrl, IParserAccessor)
             ' The two numbers are a byte offset and a length into the page's string resource, which
-            ' holds Dialysis/DialysisRequest.aspx as it is. This chunk covers bytes 4895 to 5536.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4895, 642, True))
+            ' holds Dialysis/DialysisRequest.aspx as it is. This chunk covers bytes 4972 to 5613.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(4972, 642, True))
             Return ctrl
         End Function
 
@@ -637,8 +637,8 @@ Namespace ASP
 
         ''' <summary>
         ''' AppSearch interleaves static markup chunks from the string resource with the input
-        ''' controls, in page order. Each chunk is the markup between two server controls: 6769 + 215 =
-        ''' 6984 is where txt_StartDate starts, and its tag ends at 7166. Adding or removing text in
+        ''' controls, in page order. Each chunk is the markup between two server controls: 6846 + 215 =
+        ''' 7061 is where txt_StartDate starts, and its tag ends at 7243. Adding or removing text in
         ''' the .aspx therefore shifts every later offset.
         ''' </summary>
         <DebuggerNonUserCode()>
@@ -649,79 +649,79 @@ Namespace ASP
             ctrl.ID = "AppSearch"
             CType(ctrl, IAttributeAccessor).SetAttribute("style", "display: block; height: 92%; box-sizing: border-box;" & vbCrLf & "                                    width: 100%")
             Dim parser As IParserAccessor = CType(ctrl, IParserAccessor)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6769, 215, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6846, 215, True))
             Dim startDate As HtmlInputText = Me.__BuildControltxt_StartDate()
             parser.AddParsedSubObject(startDate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7166, 245, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7243, 245, True))
             Dim frequency As HtmlInputText = Me.__BuildControltxt_frequency()
             parser.AddParsedSubObject(frequency)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7564, 246, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7641, 246, True))
             Dim dryWeight As HtmlInputText = Me.__BuildControltxt_dryweight()
             parser.AddParsedSubObject(dryWeight)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(7988, 253, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(8065, 253, True))
             Dim dialysisType As HtmlInputText = Me.__BuildControltxt_dialysisType()
             parser.AddParsedSubObject(dialysisType)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(8397, 250, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(8474, 250, True))
             Dim dialysateType As HtmlInputText = Me.__BuildControltxt_dialysateType()
             parser.AddParsedSubObject(dialysateType)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(8804, 305, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(8881, 305, True))
             Dim duration As HtmlInputText = Me.__BuildControltxt_duration()
             parser.AddParsedSubObject(duration)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(9336, 256, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(9413, 256, True))
             Dim heparin As HtmlInputCheckBox = Me.__BuildControlchkHeparinYes()
             parser.AddParsedSubObject(heparin)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(9651, 249, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(9728, 249, True))
             Dim antiCoag As HtmlInputText = Me.__BuildControltxt_AntiCoag()
             parser.AddParsedSubObject(antiCoag)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(10041, 255, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(10118, 255, True))
             Dim antiCoagType As HtmlInputText = Me.__BuildControltxt_AntiCoagType()
             parser.AddParsedSubObject(antiCoagType)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(10450, 242, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(10527, 242, True))
             Dim dosage As HtmlInputText = Me.__BuildControltxt_Dosage()
             parser.AddParsedSubObject(dosage)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(10870, 244, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(10947, 244, True))
             Dim infusion As HtmlInputText = Me.__BuildControltxt_Infusion()
             parser.AddParsedSubObject(infusion)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11294, 251, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11371, 251, True))
             Dim bloodFlowRate As HtmlInputText = Me.__BuildControltxt_bloodflowrate()
             parser.AddParsedSubObject(bloodFlowRate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11730, 255, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11807, 255, True))
             Dim dialysateFlowRate As HtmlInputText = Me.__BuildControltxt_dialysateflowrate()
             parser.AddParsedSubObject(dialysateFlowRate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12174, 249, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12251, 249, True))
             Dim hbv As HtmlInputCheckBox = Me.__BuildControlchkHBV()
             parser.AddParsedSubObject(hbv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12492, 151, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12569, 151, True))
             Dim hbsAgDate As HtmlInputText = Me.__BuildControltxtHbsAgDate()
             parser.AddParsedSubObject(hbsAgDate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12815, 71, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12892, 71, True))
             Dim hcv As HtmlInputCheckBox = Me.__BuildControlchkHCV()
             parser.AddParsedSubObject(hcv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12955, 151, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13032, 151, True))
             Dim hcvDate As HtmlInputText = Me.__BuildControltxthcvDate()
             parser.AddParsedSubObject(hcvDate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13276, 71, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13353, 71, True))
             Dim hiv As HtmlInputCheckBox = Me.__BuildControlchkHIV()
             parser.AddParsedSubObject(hiv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13416, 122, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13493, 122, True))
             Dim hivDate As HtmlInputText = Me.__BuildControltxtHivDate()
             parser.AddParsedSubObject(hivDate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13708, 73, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13785, 73, True))
             Dim hbsAb As HtmlInputCheckBox = Me.__BuildControlchkHBsAb()
             parser.AddParsedSubObject(hbsAb)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13852, 126, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13929, 126, True))
             Dim hbsAbDate As HtmlInputText = Me.__BuildControltxtHbsAbDate()
             parser.AddParsedSubObject(hbsAbDate)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(14152, 251, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(14229, 251, True))
             Dim patStatus As DropDownList = Me.__BuildControlddlPatStatus()
             parser.AddParsedSubObject(patStatus)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(14743, 165, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(14820, 165, True))
             Dim remarks As HtmlTextArea = Me.__BuildControltxtRemarks()
             parser.AddParsedSubObject(remarks)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(15171, 408, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(15248, 408, True))
             Dim commorbidities As CheckBoxList = Me.__BuildControlchkcommorbidities()
             parser.AddParsedSubObject(commorbidities)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(15793, 91, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(15870, 91, True))
             Dim dialysateTypeHidden As HtmlInputHidden = Me.__BuildControlhidDialysateType()
             parser.AddParsedSubObject(dialysateTypeHidden)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                                    "))
@@ -740,7 +740,7 @@ Namespace ASP
             Dim dpSlnoHidden As HtmlInputHidden = Me.__BuildControlhidDPSlno()
             parser.AddParsedSubObject(dpSlnoHidden)
             ' From the end of hidDPSlno to AppSearch's closing tag.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16554, 21, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16631, 21, True))
             Return ctrl
         End Function
 
@@ -910,10 +910,10 @@ Namespace ASP
             Dim patientInfoDiv As HtmlGenericControl = Me.__BuildControlPatientInfo()
             parser.AddParsedSubObject(patientInfoDiv)
             ' The markup between PatientInfo and AppSearch, then between AppSearch and btnPrev.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6604, 21, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6681, 21, True))
             Dim searchDiv As HtmlGenericControl = Me.__BuildControlAppSearch()
             parser.AddParsedSubObject(searchDiv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16581, 100, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16658, 100, True))
             Dim prevButton As HtmlButton = Me.__BuildControlbtnPrev()
             parser.AddParsedSubObject(prevButton)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                        "))
@@ -997,7 +997,7 @@ Namespace ASP
             Dim firstPanel As UpdatePanel = Me.__BuildControlupdatepanel1()
             parser.AddParsedSubObject(firstPanel)
             ' The markup between the two UpdatePanels.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5621, 133, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5698, 133, True))
             Dim secondPanel As UpdatePanel = Me.__BuildControlupdatepanel2()
             parser.AddParsedSubObject(secondPanel)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                </div>" & vbCrLf & "    </div>" & vbCrLf & "    "))
@@ -1030,7 +1030,7 @@ Namespace ASP
             ' variables. It is HTML-encoded before being written into <head>, ahead of <title>.
             __w.Write(HttpUtility.HtmlEncode(Request("Module")))
             ' The rest of the head and the body, up to form1.
-            Me.WriteUTF8ResourceString(__w, 290, 3568, True)
+            Me.WriteUTF8ResourceString(__w, 290, 3645, True)
             parameterContainer.Controls(0).RenderControl(__w)
             __w.Write(vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf)
         End Sub

@@ -55,7 +55,9 @@
 
                     }
                 });
-                $("#txt_StartDate").datepicker('setDate', dttoday);
+                if ($("#txt_StartDate").val() == "") {
+                    $("#txt_StartDate").datepicker('setDate', dttoday);
+                }
 
                 $(".dateclass").datepicker('destroy').datepicker({ dateFormat: 'dd/mm/yy', changeMonth: true, changeYear: true,
                     beforeShow: function (input) {

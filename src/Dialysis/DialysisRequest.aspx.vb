@@ -147,10 +147,9 @@ Partial Class Dialysis_DialysisRequest
 
         End If
 
-        Dim gen1 As New GenFunction
-        gen1.RunScript(Me, "DrawPicker();")
+        gen.RunScript(Me, "DrawPicker();")
 
-        gen1.RunScript(Me, "EnableControls();")
+        gen.RunScript(Me, "EnableControls();")
 
     End Sub
     Private Sub RunScript(Script As String, Optional addScriptTag As Boolean = False)

@@ -93,7 +93,7 @@ Partial Class Dialysis_DialysisRequest
             DisableControls()
             LoadPreviousPrescriptions(Me._opConsulDto.OpnKey, Request("DPSLNO"))
             FillCheckboxList()
-            LoadCommodities()
+            LoadCommorbidities()
 
 
         End If
@@ -171,7 +171,7 @@ Partial Class Dialysis_DialysisRequest
         chkcommorbidities.DataValueField = "CBC_CODE"
         chkcommorbidities.DataBind()
     End Sub
-    Sub LoadCommodities()
+    Sub LoadCommorbidities()
 
         Dim dtCommorbidities As New DataTable
         Dim CommorbiditiesBll As New Cylaza.Mediware.CAS.Domain.DialysisBLL
@@ -231,7 +231,7 @@ Partial Class Dialysis_DialysisRequest
             btSave.Disabled = False
             gn.RunScript(Me, "ShowError('Info','Data Saved Successfully');", True)
             LoadPreviousPrescriptions(Me._opConsulDto.OpnKey, Request("DPSLNO"))
-            LoadCommodities()
+            LoadCommorbidities()
         Else
 
             gn.RunScript(Me, "ShowError('Error','Unable to save dialysis details.');", True)
@@ -247,7 +247,7 @@ Partial Class Dialysis_DialysisRequest
         Dim OpnKey As Int64 = hdnopnkey.Value
         LoadPreviousPrescriptions(OpnKey, DpSlno)
 
-        LoadCommodities()
+        LoadCommorbidities()
 
         DisableControls("P")
     End Sub
@@ -495,13 +495,13 @@ Partial Class Dialysis_DialysisRequest
 
 
         ' Dialysis Type
-        Dim dtDialysisTyoes As DataTable
+        Dim dtDialysisTypes As DataTable
         Dim TypeBLL As New Cylaza.Mediware.CAS.Domain.DialysisBLL
 
-        dtDialysisTyoes = TypeBLL.GetDialysisTypes("")
+        dtDialysisTypes = TypeBLL.GetDialysisTypes("")
 
         If Not IsDBNull(_drPresc("DTC_CODE")) Then
-            Dim dtDialysisType() As DataRow = dtDialysisTyoes.Select("[DTC_CODE]='" & _drPresc("DTC_CODE").ToString().Replace("'", "''") & "'")
+            Dim dtDialysisType() As DataRow = dtDialysisTypes.Select("[DTC_CODE]='" & _drPresc("DTC_CODE").ToString().Replace("'", "''") & "'")
             If Not IsNothing(dtDialysisType) Then
                 If dtDialysisType.Count > 0 Then
                     txt_dialysisType.Value = dtDialysisType(0)("DTC_DESCRIPTION").ToString()

@@ -685,7 +685,7 @@ Partial Class Dialysis_DialysisRequest
         For Each litem As ListItem In chkcommorbidities.Items
             Dim objcommo As New Cylaza.Mediware.CAS.Core.PatientCommorbidities
             objcommo.CommorbidityCode = litem.Value
-            objcommo.PatientNo = Request("Pt_No").Trim().ToString()
+            objcommo.PatientNo = Request("Pt_No").Trim()
             If litem.Selected = True Then
                 objcommo.CommStat = "Y"
             Else
@@ -702,9 +702,9 @@ Partial Class Dialysis_DialysisRequest
         If (Request("VisitDate") IsNot Nothing) Then
 
 
-            If gen.ConvertToDate(Request("VisitDate").ToString(), objDialysisdto.ReqDate, "dd/MM/yyyy") = False Then
+            If gen.ConvertToDate(Request("VisitDate"), objDialysisdto.ReqDate, "dd/MM/yyyy") = False Then
 
-                gen.ConvertToDate(CDate(Request("VisitDate").ToString()).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture), objDialysisdto.ReqDate, "dd/MM/yyyy")
+                gen.ConvertToDate(CDate(Request("VisitDate")).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture), objDialysisdto.ReqDate, "dd/MM/yyyy")
 
             End If
 
